@@ -19,6 +19,7 @@ namespace JALVIVIK.Windows.Forms
 		UseTab                   = 0x00000008,
 		FileSystemOnly           = 0x00000010,
 		FileSystemDirs           = 0x00000020,
+		Enabled                  = FileSystem | URLHistory | URLMRU,
 
 		AutoSuggestForceOn       = 0x10000000,
         AutoSuggestForceOff      = 0x20000000,
