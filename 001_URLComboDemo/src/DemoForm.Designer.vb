@@ -72,7 +72,7 @@ Partial Class DemoForm
         Me._urlComboBox.Flags = JALVIVIK.Windows.Forms.AutoCompleteFlags.Enabled
         Me._urlComboBox.Location = New System.Drawing.Point(61, 5)
         Me._urlComboBox.MRUKey = "Software\Microsoft\Internet Explorer\TypedURLs"
-        Me._urlComboBox.MRUKeyHive = JALVIVIK.Windows.Forms.MRUKeyHive.CURRENT_USER
+        Me._urlComboBox.MRUKeyHive = JALVIVIK.Windows.Forms.MRUKeyHive.CurrentUser
         Me._urlComboBox.Name = "_urlComboBox"
         Me._urlComboBox.Size = New System.Drawing.Size(461, 21)
         Me._urlComboBox.TabIndex = 0
@@ -105,7 +105,7 @@ Partial Class DemoForm
         '
         'DemoForm
         '
-        Me.AcceptButton = Me.goButton
+        Me.AcceptButton = Me.Button1
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(570, 374)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me._axWebBrowser, Me.Panel1})
