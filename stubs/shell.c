@@ -6,12 +6,13 @@
 
 typedef struct { int left, top, right, bottom; } Rect;
 
-/* Laid out as ComboBoxInfo in URLComboBox.cs. */
+/* Laid out as Windows' COMBOBOXINFO, whose stateButton is a 32-bit DWORD. */
 typedef struct {
 	int cbSize;
 	Rect rcItem;
 	Rect rcButton;
-	void *stateButton, *hwndCombo, *hwndEdit, *hwndList;
+	uint32_t stateButton;
+	void *hwndCombo, *hwndEdit, *hwndList;
 } ComboBoxInfo;
 
 int GetComboBoxInfo(void *hwndCombo, ComboBoxInfo *info)

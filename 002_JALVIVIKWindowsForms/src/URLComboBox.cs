@@ -49,7 +49,7 @@ namespace JALVIVIK.Windows.Forms
 		public int   cbSize;
 		public Rect  rcItem;
 		public Rect  rcButton;
-		public IntPtr stateButton;
+		public int   stateButton;
 		public IntPtr hwndCombo;
 		public IntPtr hwndEdit;
 		public IntPtr hwndList; 

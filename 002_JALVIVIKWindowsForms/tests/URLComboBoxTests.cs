@@ -1,5 +1,7 @@
 using System;
+using System.IO;
 using System.Linq;
+using System.Runtime.InteropServices;
 using System.Windows.Forms;
 using Microsoft.Win32;
 using Xunit;
@@ -43,6 +45,28 @@ namespace JALVIVIK.Windows.Forms.Tests
 			form.ActiveControl = combo;
 			combo.Text = text;
 			form.ValidateChildren();
+		}
+
+		[DllImport("libc")]
+		private static extern int dup(int fd);
+		[DllImport("libc")]
+		private static extern int dup2(int fd, int fd2);
+
+		// The stand-in for SHAutoComplete reports each call on stderr (descriptor 2).
+		[Fact]
+		public void ShownComboAttachesAutocompleteToItsEditBox()
+		{
+			string log = Path.GetTempFileName(), expected;
+			int stderr = dup(2);
+			using (FileStream file = File.OpenWrite(log))
+			using (Form form = new Form())
+			{
+				dup2((int)file.SafeFileHandle.DangerousGetHandle(), 2);
+				expected = string.Format("window 0x{0:x}, flags 0x7", Show(form, "", MRUKeyHive.CurrentUser).Handle.ToInt64());
+				dup2(stderr, 2);
+			}
+			Assert.Contains(expected, File.ReadAllText(log));
+			File.Delete(log);
 		}
 
 		[Theory]
