@@ -236,7 +236,8 @@ namespace JALVIVIK.Windows.Forms
 			if (UnManagedMethods.GetComboBoxInfo(base.Handle, ref cbInfo))
 				UnManagedMethods.SHAutoComplete(cbInfo.hwndEdit, (IntPtr)(int) _flags);
 
-			MRUFill();
+			// Items outlive a recreated handle, so the list is read only on the first creation.
+			if (!RecreatingHandle) MRUFill();
 		}
 		#endregion
 	}
